@@ -65,7 +65,7 @@ Module mdlXml
     ''' <param name="strValue1" >サブＫＥＹ１に該当する内部文字列</param>
     ''' <param name="strValue2" >サブＫＥＹ２に該当する内部文字列</param>
     Public Sub GetNode(ByVal strCat As String, ByVal strKey As String _
-                , ByRef strValue1 As String, ByRef strValue2 As String)
+                , ByRef strValue1 As String, Optional ByRef strValue2 As String = "")
         Dim RootElem As XmlElement
         Dim CatElem As XmlElement
         Dim ElemElem As XmlElement
@@ -589,7 +589,7 @@ Module mdlXml
             Dim i As String = strShortcutPathArray(intWhiler)
             ' The key is the file name up to its first dot, lowercased, so "My.App.lnk" gives
             ' "my". Files that share that key overwrite each other, and the last one wins.
-            strShortcut = i.Split("\")
+            strShortcut = i.Split("\"c, "/"c)
             Dim j As String = strShortcut(UBound(strShortcut))
             strShortcut = j.Split(".")
 
