@@ -136,7 +136,7 @@ Partial Public Class frmInfo
         strFilePath = txtPath.Text
 
         If System.IO.File.Exists(strFilePath) = True Then
-            fsStreamRead = New System.IO.StreamReader(strFilePath)
+            fsStreamRead = New System.IO.StreamReader(strFilePath, System.Text.Encoding.GetEncoding(932))
             ' Only the first line is read, which is the URL line that WriteParseFile writes. A
             ' missing file gives "".
             strUrl = fsStreamRead.ReadLine
@@ -169,9 +169,9 @@ Partial Public Class frmInfo
         If Me.cmbSubject.Text = "全て" Or Me.cmbSubject.Text = "" Then
             strSetupwrite = "getchildvalue,item,title"
         Else
-            strSetupwrite = "getbrothervalue,item," & Me.cmbSubject.Text & ",title"
+            strSetupwrite = "getbrothervalue,dc:subject," & Me.cmbSubject.Text & ",title"
         End If
-        fsSteamWrite = New System.IO.StreamWriter(strFileName)
+        fsSteamWrite = New System.IO.StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding(932))
         fsSteamWrite.Write(Me.txtUrl.Text & vbCrLf & strSetupwrite)
         fsSteamWrite.Close()
     End Sub

@@ -179,14 +179,14 @@ Friend Module mdlRSS
                     XmlNodeList0 = xmlTempNode.GetElementsByTagName("link")
                     For intCount As Short = 0 To XmlNodeList1.Count - 1
                         If strInfo.Length = 0 Then
-                            strInfo = XmlNodeList1.Item(0).InnerText
-                            If XmlNodeList0.Item(0) IsNot Nothing Then
-                                strLink = XmlNodeList0.Item(0).InnerText
+                            strInfo = XmlNodeList1.Item(intCount).InnerText
+                            If XmlNodeList0.Item(intCount) IsNot Nothing Then
+                                strLink = XmlNodeList0.Item(intCount).InnerText
                             End If
                         Else
-                            strInfo = strInfo & Chr(10) & XmlNodeList1.Item(0).InnerText.Replace(Chr(10), "　")
-                            If XmlNodeList0.Item(0) IsNot Nothing Then
-                                strLink = strLink & Chr(10) & XmlNodeList0.Item(0).InnerText
+                            strInfo = strInfo & Chr(10) & XmlNodeList1.Item(intCount).InnerText.Replace(Chr(10), "　")
+                            If XmlNodeList0.Item(intCount) IsNot Nothing Then
+                                strLink = strLink & Chr(10) & XmlNodeList0.Item(intCount).InnerText
                             End If
                         End If
                     Next
