@@ -8,12 +8,6 @@ Imports Xunit
 <Collection("CRLaunch")>
 Public Class DialogTests
 
-    Private Shared Function Value(ByVal strCat As String, ByVal strKey As String) As String
-        Dim strValue As String = ""
-        GetNode(strCat, strKey, strValue)
-        Return strValue
-    End Function
-
     Private Shared Function Rows(ByVal lsv As ListView) As String()
         Return lsv.Items.Cast(Of ListViewItem).Select(Function(item) String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(subItem) subItem.Text))).ToArray()
     End Function
@@ -34,7 +28,7 @@ Public Class DialogTests
         frm.cmbMinute.SelectedItem = "30"
         frm.txtTitle.Text = "歯医者"
         frm.cmdAdd.PerformClick()
-        Assert.Equal("歯医者", Value("schedule", Date.Now.ToString("yyyyMM") & "050930"))
+        Assert.Equal("歯医者", NodeValue("schedule", Date.Now.ToString("yyyyMM") & "050930"))
         Assert.Equal({strMonth & "月05日|09：30|歯医者|"}, Rows(frm.lsvSchedule))
 
         frm.rdbWeek.Checked = True
@@ -44,18 +38,18 @@ Public Class DialogTests
         frm.cmbMinute.SelectedItem = "05"
         frm.txtTitle.Text = "ごみ出し"
         frm.cmdAdd.PerformClick()
-        Assert.Equal("ごみ出し", Value("schedule", "everywk20705"))
+        Assert.Equal("ごみ出し", NodeValue("schedule", "everywk20705"))
         Assert.Equal({"|07：05|ごみ出し|"}, Rows(frm.lsvSchedule))
         frm.lsvSchedule.Items(0).Selected = True
         frm.cmdDelete.PerformClick()
-        Assert.Equal("", Value("schedule", "everywk20705"))
+        Assert.Equal("", NodeValue("schedule", "everywk20705"))
         Assert.Empty(Rows(frm.lsvSchedule))
 
         frm.rdbDay.Checked = True
         Assert.Equal({strMonth & "月05日|09：30|歯医者|"}, Rows(frm.lsvSchedule))
         frm.lsvSchedule.Items(0).Selected = True
         frm.cmdDelete.PerformClick()
-        Assert.Equal("", Value("schedule", Date.Now.ToString("yyyyMM") & "050930"))
+        Assert.Equal("", NodeValue("schedule", Date.Now.ToString("yyyyMM") & "050930"))
         Assert.Empty(Rows(frm.lsvSchedule))
         frm.cmdClose.PerformClick()
     End Sub
@@ -90,15 +84,9 @@ Public Class DialogTests
         frm.cmbMinute.SelectedItem = "30"
         frm.txtTitle.Text = "歯医者"
         Assert.Equal({"Error|日付・時刻に誤りがあります。"}, CloseDialogs(Sub() frm.cmdAdd.PerformClick()))
-        Assert.Null(GetNodesOf("schedule"))
+        Assert.Null(NodeKeys("schedule"))
         frm.cmdClose.PerformClick()
     End Sub
-
-    Private Shared Function GetNodesOf(ByVal strCat As String) As String()
-        Dim strKeys(), strValue1(), strValue2() As String
-        GetNodes(strCat, strKeys, strValue1, strValue2)
-        Return strKeys
-    End Function
 
     ''' <summary>Runs frmInfo from the program's folder, as the program is started, and closes it.</summary>
     Private Shared Sub WithRssDialog(ByVal action As Action(Of frmInfo))
@@ -160,7 +148,7 @@ Public Class DialogTests
             Sub(frm)
                 frm.txtTitle.Text = "題"
                 Assert.Equal({"入力エラー|ＲＳＳのＵＲＬ、タイトルは必須です。"}, CloseDialogs(Sub() frm.cmdAdd.PerformClick()))
-                Assert.Null(GetNodesOf("readxmlfiles"))
+                Assert.Null(NodeKeys("readxmlfiles"))
 
                 frm.txtUrl.Text = strFeed
                 frm.mudInfoKeepDisp.Value = 3
@@ -178,7 +166,7 @@ Public Class DialogTests
                 frm.lsvInfoFile.Items(0).Selected = False
                 frm.lsvInfoFile.Items(0).Selected = True
                 frm.cmdDelete.PerformClick()
-                Assert.Null(GetNodesOf("readxmlfiles"))
+                Assert.Null(NodeKeys("readxmlfiles"))
                 Assert.False(File.Exists(strPath))
                 Assert.Empty(Rows(frm.lsvInfoFile))
             End Sub)
@@ -206,7 +194,7 @@ Public Class DialogTests
         frm.txtShcutImpPath.Text = "/links"
         frm.cmdHozon.PerformClick()
         frm.cmdClose.PerformClick()
-        Assert.Equal({"0.7", "on", "G", "activevisible", "500"}, {Value("settings", "opacity"), Value("settings", "soundswitch"), Value("settings", "hotkey"), Value("settings", "hotkeyproc"), Value("settings", "InfoDispTime")})
+        Assert.Equal({"0.7", "on", "G", "activevisible", "500"}, {NodeValue("settings", "opacity"), NodeValue("settings", "soundswitch"), NodeValue("settings", "hotkey"), NodeValue("settings", "hotkeyproc"), NodeValue("settings", "InfoDispTime")})
 
         frm = ShowSetting()
         Assert.Equal(7, frm.hsbOpacity.Value)
@@ -230,7 +218,7 @@ Public Class DialogTests
         Assert.False(frm.grpHKProc.Enabled)
         frm.cmdHozon.PerformClick()
         frm.cmdClose.PerformClick()
-        Assert.Equal("", Value("settings", "hotkey"))
+        Assert.Equal("", NodeValue("settings", "hotkey"))
 
         ' With nothing saved: 無効, full opacity, sound off, 100 ms and the impshortcut folder.
         FreshData()
@@ -307,14 +295,14 @@ Public Class DialogTests
         frm.TabControl1.SelectedTab = frm.TabImport
         frm.txtShcutImpPath.Text = strDir
         frm.cmdImport.PerformClick()
-        Assert.Equal(strDir, Value("settings", "impshortcutpath"))
+        Assert.Equal(strDir, NodeValue("settings", "impshortcutpath"))
         Dim strKeys(), strTargets(), strMarks() As String
         GetNodes("shortcuts", strKeys, strTargets, strMarks)
         Assert.Equal({"mine|/bin/false|", "true|/bin/true|import", "xeyes|/usr/bin/xeyes|import"},
                      strKeys.Select(Function(s, i) s & "|" & strTargets(i) & "|" & strMarks(i)).OrderBy(Function(s) s))
 
         frm.cmdAllDelete.PerformClick()
-        Assert.Equal({"mine"}, GetNodesOf("shortcuts"))
+        Assert.Equal({"mine"}, NodeKeys("shortcuts"))
         frm.cmdClose.PerformClick()
     End Sub
 End Class

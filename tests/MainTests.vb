@@ -11,12 +11,6 @@ Imports Xunit
 <Collection("CRLaunch")>
 Public Class MainTests
 
-    Private Shared Function Setting(ByVal strKey As String, Optional ByVal strCat As String = "settings") As String
-        Dim strValue As String = ""
-        GetNode(strCat, strKey, strValue)
-        Return strValue
-    End Function
-
     Private Shared Function ColorFile(ByVal strDir As String, ByVal clr As Color) As String
         Dim strPath As String = Path.Combine(strDir, clr.Name & ".bmp")
         Using bmp As New Bitmap(4, 4)

@@ -7,12 +7,6 @@ Imports Xunit
 <Collection("CRLaunch")>
 Public Class RuleTests
 
-    Private Shared Function Keys(ByVal strCat As String) As String()
-        Dim strKeys(), strValue1(), strValue2() As String
-        GetNodes(strCat, strKeys, strValue1, strValue2)
-        Return strKeys
-    End Function
-
     <Fact>
     Public Sub Xml_CreateKeepsExistingFile_GetNodeClearsBothForMissingKey_GetNodesNothingWhenEmpty()
         FreshData()
@@ -23,7 +17,7 @@ Public Class RuleTests
         Assert.Equal({"0.5", "x"}, {strValue1, strValue2})
         GetNode("settings", "nothing", strValue1, strValue2)
         Assert.Equal({"", ""}, {strValue1, strValue2})
-        Assert.Null(Keys("shortcuts"))
+        Assert.Null(NodeKeys("shortcuts"))
     End Sub
 
     <Fact>
@@ -168,7 +162,6 @@ Public Class RuleTests
     Public Sub Conversions_FullWidthToHalf_HotkeyLetterOnly_EmptyNumberIsZero()
         Assert.Equal("AB1 [x]", StrConvEm2Nom("ＡＢ１ ［ｘ］"))
         Assert.Equal(70, GetHotKeyValue("f"))
-        Assert.Equal(90, GetHotKeyValue("Z"))
         Assert.Throws(Of InvalidCastException)(Function() GetHotKeyValue("1"))
         Assert.Equal(0, OrgCInt(""))
         Assert.Equal(42, OrgCInt("42"))

@@ -62,6 +62,18 @@ Public Module TestSupport
         CRLaunch.mdlEtc.blnSound = False
     End Sub
 
+    Public Function NodeValue(ByVal strCat As String, ByVal strKey As String) As String
+        Dim strValue As String = ""
+        CRLaunch.mdlXml.GetNode(strCat, strKey, strValue)
+        Return strValue
+    End Function
+
+    Public Function NodeKeys(ByVal strCat As String) As String()
+        Dim strKeys(), strValue1(), strValue2() As String
+        CRLaunch.mdlXml.GetNodes(strCat, strKeys, strValue1, strValue2)
+        Return strKeys
+    End Function
+
     Public Function NewTempDir() As String
         Dim strDir As String = Path.Combine(strTempRoot, Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strDir)
