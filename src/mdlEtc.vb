@@ -4,7 +4,7 @@ Friend Module mdlEtc
     ''' The structure layout must match the native SHFILEINFO. A Declare without a charset uses
     ''' ANSI, so the ByValTStr fields marshal as ANSI characters.
     ''' </summary>
-    Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
     Public Structure SHFILEINFO
         Public hIcon As IntPtr ' Handle To Icon
         Public iIcon As IntPtr ' Index Of Icon Within Image List

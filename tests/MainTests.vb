@@ -122,6 +122,17 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub Typing_ShortcutFolder_GetsIconForJapanesePath_BarStillWorks()
+        FreshData()
+        Dim frm As frmMain = ShowMain()
+
+        frm.txtInput.Text = "shortcutfolder"
+        Assert.Contains("SHGetFileInfo: " & Application.StartupPath & "\image\ﾌｫﾙﾀﾞ_ｵｰﾌﾟﾝ黄色.ico", WindowsCalls(Sub() KeyUp(frm, Keys.R)))
+        frm.txtInput.Text = "setting"
+        Assert.Contains("設定画面", CloseDialogs(Sub() KeyUp(frm, Keys.Enter)))
+    End Sub
+
+    <Fact>
     Public Sub Tab_CyclesMatchingShortcutsThenBackToText()
         FreshData()
         UpdateNode("shortcuts", "notepad", "/bin/true", "")
