@@ -102,13 +102,12 @@ Partial Public Class frmInfo
         For i As Int16 = 0 To lsvInfoFile.SelectedItems.Count - 1
             strFileName = lsvInfoFile.SelectedItems(i).SubItems(2).Text
             RemoveNode("readxmlfiles", strFileName)
+            Try
+                System.IO.File.Delete(strFileName)
+            Catch objException
+                MsgBox("解析ファイル削除に失敗しました。", MsgBoxStyle.Exclamation Or MsgBoxStyle.OKOnly, "エラー")
+            End Try
         Next
-        Try
-            ' txtPath holds the path of the last selected row, filled by the selection handler.
-            System.IO.File.Delete(Me.txtPath.Text)
-        Catch objException
-            MsgBox("解析ファイル削除に失敗しました。", MsgBoxStyle.Exclamation Or MsgBoxStyle.OKOnly, "エラー")
-        End Try
 
         ShowListView()
     End Sub

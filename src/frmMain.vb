@@ -294,13 +294,19 @@ Public Class frmMain
                 System.IO.FileAccess.Read)
             ' The picture is copied into a new bitmap, so the FileStream can be closed and the
             ' file is not held open.
+            PicRefresh()
             Me.picIcon.Image = New System.Drawing.Bitmap(picIcon.Width, picIcon.Height)
             Dim g As System.Drawing.Graphics
             g = System.Drawing.Graphics.FromImage(Me.picIcon.Image)
 
-            g.DrawImage(System.Drawing.Image.FromStream(fs), 0, 0, picIcon.Width, picIcon.Height)
-            g.Dispose()
-            fs.Close()
+            Try
+                Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                    g.DrawImage(img, 0, 0, picIcon.Width, picIcon.Height)
+                End Using
+            Finally
+                g.Dispose()
+                fs.Close()
+            End Try
         Else
 
             '***関連付けられたアイコンを取得する***
@@ -314,7 +320,10 @@ Public Class frmMain
                 ic = System.Drawing.Icon.FromHandle(fi.hIcon)
 
                 '***取得したアイコンをもとにBitmap作成***
+                PicRefresh()
                 Me.picIcon.Image = ic.ToBitmap
+                ' The shell's icon handle is not owned by ic, so it is destroyed here.
+                mdlEtc.DestroyIcon(fi.hIcon)
             End If
         End If
     End Sub

@@ -123,15 +123,15 @@ Public Class frmSchedule
         Dim strDay As String
 
         If rdbDay.Checked Then
-            If cmbDay.SelectedItem < 1 Or cmbDay.SelectedItem > 31 Then
+            If cmbDay.SelectedItem < 1 Or cmbDay.SelectedItem > Date.DaysInMonth(strYear, strMonth) Then
                 flg = True
             End If
 
-            If cmbHour.SelectedItem < 0 Or cmbHour.SelectedItem > 23 Then
+            If cmbHour.SelectedItem Is Nothing Or cmbHour.SelectedItem < 0 Or cmbHour.SelectedItem > 23 Then
                 flg = True
             End If
 
-            If cmbMinute.SelectedItem < 0 Or cmbMinute.SelectedItem > 59 Then
+            If cmbMinute.SelectedItem Is Nothing Or cmbMinute.SelectedItem < 0 Or cmbMinute.SelectedItem > 59 Then
                 flg = True
             End If
 
@@ -144,6 +144,11 @@ Public Class frmSchedule
             ' the key is fixed width: month "03", day "05", 09:30 gives a key ending "03050930".
             strDay = strYear + strMonth & cmbDay.SelectedItem & cmbHour.SelectedItem & cmbMinute.SelectedItem
         ElseIf rdbWeek.Checked Then
+            If cmbHour.SelectedItem Is Nothing Or cmbMinute.SelectedItem Is Nothing Then
+                MsgBox("日付・時刻に誤りがあります。", MsgBoxStyle.Exclamation, "Error")
+                Exit Sub
+            End If
+
             ' Weekly key is "everywk" & weekday number & hour & minute. Weekday 2 at 07:05 gives
             ' "everywk20705". The day combo is ignored here.
             strDay = "everywk" + intWeek.ToString & cmbHour.SelectedItem & cmbMinute.SelectedItem

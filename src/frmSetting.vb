@@ -183,9 +183,9 @@ Public Class frmSetting
             objFolder.RootFolder = Environment.SpecialFolder.Personal
         Else
             objFolder.RootFolder = Environment.SpecialFolder.Desktop
+            objFolder.SelectedPath = Application.StartupPath
         End If
 
-        objFolder.SelectedPath = Application.StartupPath
         'フォルダー新規作成ボタンを表示しない
         objFolder.ShowNewFolderButton = False
         objFolder.RootFolder = Environment.SpecialFolder.MyComputer

@@ -7,11 +7,12 @@ Friend Module mdlEtc
     Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
     Public Structure SHFILEINFO
         Public hIcon As IntPtr ' Handle To Icon
-        Public iIcon As IntPtr ' Index Of Icon Within Image List
+        Public iIcon As Integer ' Index Of Icon Within Image List
         Public dwAttributes As Integer
         <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=260)> Public szDisplayName As String
         <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=80)> Public szTypeName As String
     End Structure
+    Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     Public Const SHGFI_ICON = &H100
     ''' <summary>
     ''' SHGFI_LARGEICON is 0, so a large icon is returned whenever SHGFI_SMALLICON is not set.
@@ -73,9 +74,10 @@ Friend Module mdlEtc
                 End If
             Next
             '一致した場合、相対パスを作成
-            If blnCheckRtn = True Then
+            If blnCheckRtn = True AndAlso (chrOriginFullPath(chrLaunchFullPath.Length) = "\" Or chrOriginFullPath(chrLaunchFullPath.Length) = "/") Then
                 ' The +1 skips the separator after the start path. "c:\app\data\x.xml" becomes
-                ' "./data\x.xml". The value must be longer than the start path.
+                ' "./data\x.xml". The value must be longer than the start path; "c:\app2\x.xml" lies
+                ' in another folder and is returned unchanged.
                 strReturn = "./" & strValue.Substring(chrLaunchFullPath.Length + 1, (chrOriginFullPath.Length) - (chrLaunchFullPath.Length + 1))
             End If
         End If
@@ -178,9 +180,11 @@ Friend Module mdlEtc
             Case "setting"
                 Dim frmSettingForm As New frmSetting
                 frmSettingForm.ShowDialog()
+                frmSettingForm.Dispose()
             Case "schedule"
                 Dim frmScheduleForm As New frmSchedule
                 frmScheduleForm.ShowDialog()
+                frmScheduleForm.Dispose()
             Case "exit"
                 frm.Close()
             Case "shortcutfolder"
@@ -193,6 +197,7 @@ Friend Module mdlEtc
             Case "rsssetting"
                 Dim frmInfoForm As New frmInfo
                 frmInfoForm.ShowDialog()
+                frmInfoForm.Dispose()
         End Select
     End Sub
 

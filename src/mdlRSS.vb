@@ -24,14 +24,14 @@ Friend Module mdlRSS
     Sub SetInfoBox(ByRef strRtnTitle As String)
         '共通
         strRtnTitle = "CRLaunch"
-        ' strInfo is cleared on every call, even when the count below has not run down. Until the
-        ' next read, the caller gets an empty string.
-        strInfo = ""
         '表示時間経過
         intInfoDispKeep -= 1
         ' intInfoDispKeep counts calls. The next file is read only once it has run down to 0 and
         ' no parse is running.
         If intInfoDispKeep > 0 Or blnParseing Then Exit Sub
+        ' strInfo is cleared only here, so until the count has run down the same text is shown
+        ' again.
+        strInfo = ""
         '初期化
         intInfoStrStart = 0
         '説明表示終了か、ファイルを読み終えたら次の説明ファイルを読み込む
@@ -149,6 +149,12 @@ Friend Module mdlRSS
             If strArgs(intCommand) = "" Then Exit For
             '命令の解析⇒実行 Getnode,id,value,VALUE代入
             results = strArgs(intCommand).Split(","c)
+            ' getvalue needs one name, getchildvalue two and getbrothervalue three fields.
+            If (results(0) = "getvalue" And results.Length < 2) Or (results(0) = "getchildvalue" And results.Length < 3) Or (results(0) = "getbrothervalue" And results.Length < 4) Then
+                strInfo = "エラー：解析に失敗しました。"
+                blnParseing = False
+                Exit Sub
+            End If
             Select Case results(0)
                 ' For each results(1) element whose text equals results(2), this takes the first
                 ' results(3) element and the first "link" under the same parent.
@@ -159,8 +165,10 @@ Friend Module mdlRSS
                             xmlTargetNode = XmlNodeList1.Item(intCount).ParentNode
                             XmlNodeList2 = xmlTargetNode.GetElementsByTagName(results(3))
                             XmlNodeList0 = xmlTargetNode.GetElementsByTagName("link")
+                            ' An item without a results(3) element is skipped.
+                            If XmlNodeList2.Item(0) Is Nothing Then Continue For
                             If strInfo.Length = 0 Then
-                                strInfo = XmlNodeList2.Item(0).InnerText
+                                strInfo = XmlNodeList2.Item(0).InnerText.Replace(Chr(10), "　")
                                 If XmlNodeList0.Item(0) IsNot Nothing Then
                                     strLink = XmlNodeList0.Item(0).InnerText
                                 End If
@@ -179,7 +187,7 @@ Friend Module mdlRSS
                     XmlNodeList0 = xmlTempNode.GetElementsByTagName("link")
                     For intCount As Short = 0 To XmlNodeList1.Count - 1
                         If strInfo.Length = 0 Then
-                            strInfo = XmlNodeList1.Item(intCount).InnerText
+                            strInfo = XmlNodeList1.Item(intCount).InnerText.Replace(Chr(10), "　")
                             If XmlNodeList0.Item(intCount) IsNot Nothing Then
                                 strLink = XmlNodeList0.Item(intCount).InnerText
                             End If
@@ -198,8 +206,10 @@ Friend Module mdlRSS
                         xmlTempNode = XmlNodeList2.Item(intCount)
                         XmlNodeList1 = xmlTempNode.GetElementsByTagName(results(2))
                         XmlNodeList0 = xmlTempNode.GetElementsByTagName("link")
+                        ' An item without a results(2) element is skipped.
+                        If XmlNodeList1.Item(0) Is Nothing Then Continue For
                         If strInfo.Length = 0 Then
-                            strInfo = XmlNodeList1.Item(0).InnerText
+                            strInfo = XmlNodeList1.Item(0).InnerText.Replace(Chr(10), "　")
                             If XmlNodeList0.Item(0) IsNot Nothing Then
                                 strLink = XmlNodeList0.Item(0).InnerText
                             End If
@@ -243,8 +253,9 @@ Friend Module mdlRSS
     End Sub
 
     ''' <summary>
-    ''' Counts the line feeds in characters 0..intInfoStrStart. This gives the zero-based item index
-    ''' under the ticker, or -1 when there is no text.
+    ''' Counts the line feeds in characters 0..intInfoStrStart, or up to the last character once the
+    ''' start has moved past it. This gives the zero-based item index under the ticker, or -1 when
+    ''' there is no text.
     ''' </summary>
     Public Function GetCurrentIndex()
         '一覧表示のインデックスを取得する
@@ -255,7 +266,7 @@ Friend Module mdlRSS
         If chrInfo.Length = 0 Then
             Return -1
         Else
-            For intCount As Short = 0 To intInfoStrStart
+            For intCount As Short = 0 To Math.Min(intInfoStrStart, chrInfo.Length - 1)
                 If chrInfo(intCount) = Chr(10) Then
                     intResult += 1
                 End If
@@ -276,8 +287,8 @@ Friend Module mdlRSS
         '情報ストリングがNullもしくは先頭の場合は処理を終了
         If strInfo Is Nothing Then Exit Sub
         Dim chrInfo() As Char = strInfo.ToCharArray
-        Do While intSetCount <= 1 And intCounter > 0 And intCounter < chrInfo.Length - 1
-            If chrInfo(intCounter) = Chr(10) Then
+        Do While intSetCount <= 1 And intCounter > 0 And intCounter <= chrInfo.Length
+            If intCounter < chrInfo.Length AndAlso chrInfo(intCounter) = Chr(10) Then
                 intSetCount += 1
             End If
             intCounter -= 1
@@ -293,7 +304,7 @@ Friend Module mdlRSS
         Dim chrInfo() As Char = strInfo.ToCharArray
         ' Stops on the next line feed. DispRss then shows the padding that leads into the next
         ' item.
-        Do While chrInfo(intCounter) <> Chr(10) And intCounter > 0 And intCounter < chrInfo.Length - 1
+        Do While intCounter >= 0 AndAlso intCounter < chrInfo.Length - 1 AndAlso chrInfo(intCounter) <> Chr(10)
             intCounter += 1
         Loop
         intInfoStrStart = intCounter

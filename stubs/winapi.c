@@ -21,6 +21,13 @@ int32_t UnregisterHotKey(void *hWnd, int32_t id)
     return 1;
 }
 
+/* user32 DestroyIcon: there are no icon handles here; answers success (non-zero). */
+int32_t DestroyIcon(void *hIcon)
+{
+    fprintf(stderr, "user32 DestroyIcon: %p\n", hIcon);
+    return 1;
+}
+
 /* winmm.dll mciSendStringA: nothing is played; answers 0 (no error). */
 int64_t mciSendStringA(const char *lpstrCommand, const char *lpstrReturnString,
                        int64_t uReturnLength, int64_t hwndCallback)

@@ -77,12 +77,22 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub Schedule_MissingDayIsRefused()
+    Public Sub Schedule_MissingDayHourOrMinuteIsRefused()
         FreshData()
         Dim frm As frmSchedule = ShowSchedule()
         frm.cmbHour.SelectedItem = "09"
         frm.cmbMinute.SelectedItem = "30"
         frm.txtTitle.Text = "歯医者"
+        Assert.Equal({"Error|日付・時刻に誤りがあります。"}, CloseDialogs(Sub() frm.cmdAdd.PerformClick()))
+        Assert.Null(NodeKeys("schedule"))
+        frm.cmbDay.SelectedItem = "05"
+        frm.cmbHour.SelectedIndex = -1
+        Assert.Equal({"Error|日付・時刻に誤りがあります。"}, CloseDialogs(Sub() frm.cmdAdd.PerformClick()))
+        Assert.Null(NodeKeys("schedule"))
+
+        frm.rdbWeek.Checked = True
+        frm.cmbHour.SelectedItem = "07"
+        frm.cmbMinute.SelectedIndex = -1
         Assert.Equal({"Error|日付・時刻に誤りがあります。"}, CloseDialogs(Sub() frm.cmdAdd.PerformClick()))
         Assert.Null(NodeKeys("schedule"))
         frm.cmdClose.PerformClick()

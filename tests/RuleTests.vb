@@ -91,15 +91,26 @@ Public Class RuleTests
     Public Sub ParseCommands_GetvalueGetchildvalueGetbrothervalue_UnknownAndErrors()
         FreshData()
         Dim strDir As String = NewTempDir()
-        Dim strFeed As String = WriteFeed(strDir, "局", {"一", "http://h/1", "経済"}, {"二", "http://h/2", "政治"}, {"三", "http://h/3", "経済"})
+        ' A line feed inside the first item's text must not split it: Chr(10) separates items.
+        Dim strFeed As String = WriteFeed(strDir, "局", {"一" & vbLf & "面", "http://h/1", "経済"}, {"二", "http://h/2", "政治"}, {"三", "http://h/3", "経済"}, {"四", "http://h/4", ""})
         Parse(strDir, strFeed, "getvalue,title")
-        Assert.Equal("局" & vbLf & "一" & vbLf & "二" & vbLf & "三", strInfo)
+        Assert.Equal("局" & vbLf & "一　面" & vbLf & "二" & vbLf & "三" & vbLf & "四", strInfo)
+        Parse(strDir, strFeed, "getvalue,item")
+        Assert.StartsWith("一　面http://h/1経済" & vbLf & "二", strInfo)
         Parse(strDir, strFeed, "getchildvalue,item,title")
-        Assert.Equal("一" & vbLf & "二" & vbLf & "三", strInfo)
-        Assert.Equal("http://h/1" & vbLf & "http://h/2" & vbLf & "http://h/3", strLink)
+        Assert.Equal("一　面" & vbLf & "二" & vbLf & "三" & vbLf & "四", strInfo)
+        Assert.Equal("http://h/1" & vbLf & "http://h/2" & vbLf & "http://h/3" & vbLf & "http://h/4", strLink)
         Parse(strDir, strFeed, "getbrothervalue,dc:subject,経済,title")
-        Assert.Equal("一" & vbLf & "三", strInfo)
+        Assert.Equal("一　面" & vbLf & "三", strInfo)
         Assert.Equal("http://h/1" & vbLf & "http://h/3", strLink)
+        ' Items without the asked element are skipped; a command missing its fields is an error.
+        Parse(strDir, strFeed, "getchildvalue,item,dc:subject")
+        Assert.Equal("経済" & vbLf & "政治" & vbLf & "経済", strInfo)
+        Assert.Equal("http://h/1" & vbLf & "http://h/2" & vbLf & "http://h/3", strLink)
+        Parse(strDir, strFeed, "getbrothervalue,title,四,dc:subject")
+        Assert.Equal("表示する情報はありません。", strInfo)
+        Parse(strDir, strFeed, "getvalue")
+        Assert.Equal("エラー：解析に失敗しました。", strInfo)
         Parse(strDir, strFeed, "getsomething,item")
         Assert.Equal("命令を認識できませんgetsomething", strInfo)
         Parse(strDir, strFeed, "getchildvalue,nothing,title")
@@ -139,12 +150,20 @@ Public Class RuleTests
         Assert.Equal(0, GetCurrentIndex())
         PreviewRssTitle()
         Assert.Equal(0, intInfoStrStart)
+        NextRssTitle()
+        Assert.Equal(2, intInfoStrStart)
         intInfoStrStart = 3
         NextRssTitle()
         Assert.Equal(5, intInfoStrStart)
         Assert.Equal(2, GetCurrentIndex())
+        ' After the last frame the start is one past the text.
+        intInfoStrStart = 8
+        Assert.Equal(2, GetCurrentIndex())
+        NextRssTitle()
+        Assert.Equal(8, intInfoStrStart)
         strInfo = ""
         Assert.Equal(-1, GetCurrentIndex())
+        NextRssTitle()
     End Sub
 
     <Fact>
@@ -154,6 +173,7 @@ Public Class RuleTests
         Assert.Equal("/etc/a.txt", strCurrentReplace("1", "/etc/a.txt"))
         Assert.Equal("./rss/a.txt", strCurrentReplace("2", "/opt/crlaunch/rss/A.txt"))
         Assert.Equal("/etc/somewhere/a.txt", strCurrentReplace("2", "/etc/somewhere/a.txt"))
+        Assert.Equal("/opt/CRLaunch2/a.txt", strCurrentReplace("2", "/opt/CRLaunch2/a.txt"))
         Assert.Equal("./x", strCurrentReplace("3", "./x"))
         g_strStartPath = Application.StartupPath
     End Sub

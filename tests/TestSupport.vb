@@ -172,11 +172,12 @@ Public Module TestSupport
 
     ''' <summary>
     ''' Writes an RSS 2.0 feed with one item per (title, link, category) triple and returns its path.
+    ''' An empty category leaves the item without one.
     ''' </summary>
     Public Function WriteFeed(ByVal strDir As String, ByVal strChannel As String, ByVal ParamArray strItems()() As String) As String
         Dim strXml As String = "<?xml version=""1.0"" encoding=""utf-8""?><rss version=""2.0"" xmlns:dc=""http://purl.org/dc/elements/1.1/""><channel><title>" & strChannel & "</title>"
         For Each strItem As String() In strItems
-            strXml &= "<item><title>" & strItem(0) & "</title><link>" & strItem(1) & "</link><dc:subject>" & strItem(2) & "</dc:subject></item>"
+            strXml &= "<item><title>" & strItem(0) & "</title><link>" & strItem(1) & "</link>" & If(strItem(2) = "", "", "<dc:subject>" & strItem(2) & "</dc:subject>") & "</item>"
         Next
         Dim strPath As String = Path.Combine(strDir, strChannel & ".xml")
         File.WriteAllText(strPath, strXml & "</channel></rss>")
