@@ -33,7 +33,6 @@ Public Class frmMain
     Dim id As Integer
     Dim lParam As IntPtr
     Private Function RegisterHotKey(ByVal hWnd As IntPtr, ByVal key As Keys, ByVal modifier As KeyModifiers, ByRef id As Integer, ByRef lParam As IntPtr) As Boolean
-        Dim clsEtc As New clsEtc
         Dim bln As Integer
         ' id packs the key into the low byte and the modifiers above it. lParam matches what
         ' WM_HOTKEY reports: modifiers in the low word and the key in the high word. For Ctrl (2)
@@ -75,7 +74,6 @@ Public Class frmMain
     End Sub
 #End Region
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim clsEtc As New clsEtc
 
         Me.FormBorderStyle = FormBorderStyle.FixedSingle
 
@@ -129,7 +127,6 @@ Public Class frmMain
        ByVal e As System.EventArgs) Handles timSc.Tick
 
         '***Scheduleチェック***
-        Dim clsEtc As New clsEtc
         Me.timSc.Interval = 60000
 
         If Me.txtInput.Focused = False Then
@@ -190,7 +187,6 @@ Public Class frmMain
 
     Private Sub txtInput_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInput.KeyUp
 
-        Dim clsEtc As New clsEtc
         Dim strText As String
         Select Case e.KeyCode
             Case Keys.Enter
@@ -442,7 +438,6 @@ Public Class frmMain
     End Sub
 
     Private Sub Form1_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim clsEtc As New clsEtc
 
         '***ウィンドウ位置の保存***
 
@@ -458,7 +453,6 @@ Public Class frmMain
     End Sub
 
     Private Sub SystemEvents_SessionEnding(ByVal sender As Object, ByVal e As Microsoft.Win32.SessionEndingEventArgs)
-        Dim clsEtc As New clsEtc
 
         ' Does the same saving and unregistering when Windows ends the session.
         UpdateNode("settings", "location", CStr(Me.Left), CStr(Me.Top))

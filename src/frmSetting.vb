@@ -252,7 +252,6 @@ Public Class frmSetting
 
     Private Sub cmdPlay1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPlay1.Click, cmdPlay2.Click, cmdPlay3.Click
         '*現在設定されているサウンドを再生する
-        Dim mdlEtc As New clsEtc
         Select Case sender.name
             Case "cmdPlay1"
                 Call clsEtc.PlaySound(txtSoundPath1.Text)
