@@ -92,7 +92,7 @@ Public Class frmMain
         If strhotKey <> "" And strhotKey <> "無効" Then
             ' The hotkey is always registered with Control as its only modifier. The value "無効" or
             ' an empty setting registers no hotkey.
-            RegisterHotKey(Me.Handle, CType(OrgCInt(CStr(GetHotKeyValue(strhotKey))), Keys), KeyModifiers.Control, id, lParam)
+            RegisterHotKey(Me.Handle, CType(GetHotKeyValue(strhotKey), Keys), KeyModifiers.Control, id, lParam)
         End If
 
         AddHandler Me.Activated, AddressOf FormEnter
@@ -114,7 +114,7 @@ Public Class frmMain
         '***************
         Dim strPath As String
         GetNode("settings", "bootsound", strPath)
-        clsEtc.PlaySound((strPath))
+        clsEtc.PlaySound(strPath)
 
         ' Minimizing and then restoring goes through a full window state change right after
         ' loading.
@@ -139,7 +139,7 @@ Public Class frmMain
         ' The chime plays on any tick that falls in minute 00.
         If Format(Date.Now, "mm") = "00" Then
             GetNode("settings", "clocksound", strPath)
-            clsEtc.PlaySound((strPath))
+            clsEtc.PlaySound(strPath)
         End If
 
     End Sub
@@ -208,7 +208,7 @@ Public Class frmMain
                 txtInput.Clear()
 
             Case Keys.Up
-                clsEtc.PlaySound(Application.StartupPath & "\sound\" & "" & "pi.wav")
+                clsEtc.PlaySound(Application.StartupPath & "\sound\pi.wav")
 
                 SetInfoBox(Me.Text)
 
@@ -334,8 +334,8 @@ Public Class frmMain
         ' Coordinates pass through Short, so they must fit in -32768 to 32767.
         shtX = OrgCInt(strX)
         shtY = OrgCInt(strY)
-        Me.Top = OrgCInt(CStr(shtY))
-        Me.Left = OrgCInt(CStr(shtX))
+        Me.Top = shtY
+        Me.Left = shtX
 
         '***不透明度設定
         Dim strOpacity, strInfoDispTime, strHotkey, strSound As String
