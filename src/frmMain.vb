@@ -308,7 +308,7 @@ Public Class frmMain
             '***関連付けられたアイコンを取得する***
             Dim result As IntPtr
             ' The flag asks for an icon handle, which is read from fi.hIcon below.
-            result = mdlEtc.SHGetFileInfo(strPath, 0, fi, System.Runtime.InteropServices.Marshal.SizeOf(fi), &H100)
+            result = mdlEtc.SHGetFileInfo(strPath, 0, fi, System.Runtime.InteropServices.Marshal.SizeOf(fi), mdlEtc.SHGFI_ICON)
 
             ' A zero result means no information was returned. The current image is then kept.
             If result.Equals(IntPtr.Zero) = False Then
