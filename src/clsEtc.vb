@@ -5,7 +5,7 @@ Imports System.IO
 
 Public Class clsEtc
 
-    Private Declare Function PlaySound2 Lib "winmm.dll" Alias "mciSendStringA" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Long, ByVal hwndCallback As Long) As Long
+    Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Long, ByVal hwndCallback As Long) As Long
     Declare Function RegisterHotKey Lib "user32" Alias "RegisterHotKey" (ByVal hWnd As IntPtr, ByVal id As Int32, ByVal fsModifier As Int32, ByVal vk As Int32) As Int32
     Declare Function UnregisterHotKey Lib "user32" Alias "UnregisterHotKey" (ByVal hWnd As IntPtr, ByVal id As Int32) As Int32
 
@@ -19,7 +19,7 @@ Public Class clsEtc
 
         Try
             ' The path is quoted so the MCI command still parses when it contains spaces.
-            PlaySound2("play """ + strFilePath + """", "", 0, 0)
+            mciSendString("play """ + strFilePath + """", "", 0, 0)
         Catch e
             ' Failures are shown to the user, not thrown.
             MsgBox(e.ToString)
