@@ -37,14 +37,14 @@ Partial Public Class frmInfo
         Dim strListMember(2) As String
 
         lsvInfoFile.Items.Clear()
-        GetNodes("readxmlfiles", strRepeat, strParseFileNmae, strTitle)
-        If strRepeat Is Nothing Then Exit Sub
-        For i As Int16 = 0 To strRepeat.Length - 1
+        GetNodes("readxmlfiles", strParseFileNmae, strTitle, strRepeat)
+        If strParseFileNmae Is Nothing Then Exit Sub
+        For i As Int16 = 0 To strParseFileNmae.Length - 1
             ' Column order is title, repeat, path. The selection, open and delete handlers read
             ' SubItems 0, 1 and 2 by that order, so keep them in step.
-            strListMember(0) = strParseFileNmae(i)
-            strListMember(1) = strTitle(i)
-            strListMember(2) = strRepeat(i)
+            strListMember(0) = strTitle(i)
+            strListMember(1) = strRepeat(i)
+            strListMember(2) = strParseFileNmae(i)
             lsvInfoFile.Items.Add(New ListViewItem(strListMember))
         Next
         lsvInfoFile.Sorting = SortOrder.Ascending
@@ -73,7 +73,7 @@ Partial Public Class frmInfo
         Next
     End Sub
 
-    Private Sub cmdAddPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
+    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
         ControlClear()
     End Sub
 
