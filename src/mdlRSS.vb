@@ -37,10 +37,10 @@ Friend Module mdlRSS
         '説明表示終了か、ファイルを読み終えたら次の説明ファイルを読み込む
         Erase strInfoXmlFiles
         ' Display counts arrive as strings. OrgCInt turns empty entries into 0.
-        Dim intDispTime() As String
+        Dim strDispTime() As String
         Dim strInfoTitles() As String
         '説明ファイル一式を取得
-        mdlXml.GetNodes("readxmlfiles", strInfoXmlFiles, strInfoTitles, intDispTime)
+        mdlXml.GetNodes("readxmlfiles", strInfoXmlFiles, strInfoTitles, strDispTime)
         '説明ファイルがない場合は終了
         If strInfoXmlFiles Is Nothing Then Exit Sub
         '説明ファイル数以上は、超えないようにする↓
@@ -53,7 +53,7 @@ Friend Module mdlRSS
         ' current 0, file 1 is picked. If none is found up to the end, the index falls back to 0
         ' even when that file's count is 0.
         For intCounter As Short = intCurrentReadFile To strInfoXmlFiles.Length - 1
-            If mdlEtc.OrgCInt(intDispTime(intCounter)) > 0 Then
+            If mdlEtc.OrgCInt(strDispTime(intCounter)) > 0 Then
                 '表示回数が1回以上、表示対象のXMLファイル番号を取得
                 intCurrentReadFile = intCounter
                 Exit For
@@ -64,7 +64,7 @@ Friend Module mdlRSS
             End If
         Next
         '解析に必要な回数を取得
-        intInfoDispKeep = mdlEtc.OrgCInt(intDispTime(intCurrentReadFile))
+        intInfoDispKeep = mdlEtc.OrgCInt(strDispTime(intCurrentReadFile))
         '解析スレッドを起動
         blnParseing = True
         ' The parse runs on a worker thread while this loop pumps messages. Every exit path of
