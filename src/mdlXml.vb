@@ -586,12 +586,12 @@ Module mdlXml
 
         ' With no .lnk files UBound is -1, so the loop body never runs.
         For intWhiler = 0 To UBound(strShortcutPathArray)
-            Dim i As String = strShortcutPathArray(intWhiler)
+            Dim strShortcutPath As String = strShortcutPathArray(intWhiler)
             ' The key is the file name up to its first dot, lowercased, so "My.App.lnk" gives
             ' "my". Files that share that key overwrite each other, and the last one wins.
-            strShortcut = i.Split("\"c, "/"c)
-            Dim j As String = strShortcut(UBound(strShortcut))
-            strShortcut = j.Split(".")
+            strShortcut = strShortcutPath.Split("\"c, "/"c)
+            Dim strFileName As String = strShortcut(UBound(strShortcut))
+            strShortcut = strFileName.Split(".")
 
             strAtt = strShortcut(0).ToLower
             ' CreateShortcut on an existing .lnk path opens it to read TargetPath. Nothing is
@@ -610,16 +610,16 @@ Module mdlXml
     ''' <param name="strMakeFileName">作成するXMLファイルの形式の文字列</param>
     ''' <returns>成功=0、失敗=1</returns>
     Public Function CreateCloneXml(ByVal strUrl As String, ByVal strMakeFileName As String) As Int16
-        Dim IpmXml As New XmlDocument()
+        Dim ImpXml As New XmlDocument()
         Try
             ' A load failure shows a message and returns 1 without writing the file.
-            IpmXml.Load(strUrl)
+            ImpXml.Load(strUrl)
         Catch ex As Exception
             MsgBox("ＸＭＬ解析中にエラーが発生しました。", MsgBoxStyle.Exclamation, "エラー")
             Return 1
         End Try
         ' Errors from Save are not caught here and reach the caller.
-        IpmXml.Save(strMakeFileName)
+        ImpXml.Save(strMakeFileName)
         Return 0
     End Function
 #End Region
