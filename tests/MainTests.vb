@@ -7,7 +7,7 @@ Imports System.Xml
 Imports CRLaunch
 Imports Xunit
 
-''' <summary>The bar's jobs, each driven through frmMain as the program runs it.</summary>
+''' <summary>The bar's features, each driven through frmMain as the program runs it.</summary>
 <Collection("CRLaunch")>
 Public Class MainTests
 

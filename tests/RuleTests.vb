@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports CRLaunch
 Imports Xunit
 
-''' <summary>The rules in mdlXml, clsSup, mdlRSS and mdlEtc that the jobs rest on.</summary>
+''' <summary>The rules in mdlXml, clsSup, mdlRSS and mdlEtc that the features rest on.</summary>
 <Collection("CRLaunch")>
 Public Class RuleTests
 
