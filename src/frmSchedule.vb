@@ -16,9 +16,6 @@ Public Class frmSchedule
     '-- フォームロード --
     Private Sub frmSchedule_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim a(2) As String
-
-
         Me.FormBorderStyle = FormBorderStyle.FixedSingle
 
         cmbDay.DropDownStyle = ComboBoxStyle.DropDownList

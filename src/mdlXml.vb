@@ -67,7 +67,6 @@ Module mdlXml
     Public Sub GetNode(ByVal strCat As String, ByVal strKey As String _
                 , ByRef strValue1 As String, Optional ByRef strValue2 As String = "")
         Dim RootElem As XmlElement
-        Dim CatElem As XmlElement
         Dim ElemElem As XmlElement
         Dim AtrList As XmlNodeList
         Dim aryRootElem As XmlNodeList
@@ -87,7 +86,7 @@ Module mdlXml
         'ルート要素を取得
         ElemElem = doc.DocumentElement
         aryRootElem = ElemElem.ChildNodes
-        Dim i, n, m As Int16
+        Dim i, m As Int16
 
         ' The loop does not stop on a match, so if a category name repeats, the last one wins.
         For i = 0 To aryRootElem.Count - 1
@@ -289,7 +288,6 @@ Module mdlXml
     ''' <param name="RtnListView">読み込んだスケジュールを格納するlistView</param>
     Public Sub GetSheduleNode(ByVal strYear As String, ByVal strMonth As String, ByVal RtnListView As ListView)
         Dim RootElem As XmlElement
-        Dim CatElem As XmlElement
         Dim ElemElem As XmlElement
         Dim AtrList As XmlNodeList
         Dim aryRootElem As XmlNodeList
@@ -305,7 +303,7 @@ Module mdlXml
         'ルート要素を取得
         ElemElem = doc.DocumentElement
         aryRootElem = ElemElem.ChildNodes
-        Dim i, n, m As Int16
+        Dim i, m As Int16
 
         For i = 0 To aryRootElem.Count - 1
 
@@ -402,7 +400,7 @@ Module mdlXml
         root = doc.DocumentElement
         'rootの下にある子要素にアクセス
         RtnAry1 = root.ChildNodes
-        Dim i, n, m, l, o As Int16
+        Dim i, m As Int16
 
         For i = 0 To RtnAry1.Count - 1
 
@@ -465,7 +463,7 @@ Module mdlXml
         'ルート要素を取得
         CatElem = doc.DocumentElement
         aryRootElem = CatElem.ChildNodes
-        Dim i, n, m As Int16
+        Dim i, m As Int16
 
         For i = 0 To aryRootElem.Count - 1
 
@@ -499,7 +497,6 @@ Module mdlXml
         Dim RootElem As XmlElement
         Dim CatElem As XmlElement
         Dim ElemElem As XmlElement
-        Dim AtrList As XmlNodeList
         Dim aryRootElem As XmlNodeList
         Dim aryKey(), strKey As String
 
@@ -511,7 +508,7 @@ Module mdlXml
         'ルート要素を取得
         RootElem = doc.DocumentElement
         aryRootElem = RootElem.ChildNodes
-        Dim i, n, m, l, o As Int16
+        Dim i, m, l, o As Int16
 
         'Catがshortcutsの親をCatElemに入れる
         For i = 0 To aryRootElem.Count - 1
@@ -572,7 +569,7 @@ Module mdlXml
         Dim strShortcutPathArray() As String
         Dim strImportPath As String
         Dim strShortcut() As String
-        Dim strAtt, strTarget As String
+        Dim strAtt As String
 
         ' The second value is discarded. A missing setting leaves the path empty, and the Exists
         ' check below then ends the import.
