@@ -33,16 +33,16 @@ Public Class frmMain
     Dim id As Integer
     Dim lParam As IntPtr
     Private Function RegisterHotKey(ByVal hWnd As IntPtr, ByVal key As Keys, ByVal modifier As KeyModifiers, ByRef id As Integer, ByRef lParam As IntPtr) As Boolean
-        Dim bln As Integer
+        Dim intResult As Integer
         ' id packs the key into the low byte and the modifiers above it. lParam matches what
         ' WM_HOTKEY reports: modifiers in the low word and the key in the high word. For Ctrl (2)
         ' and F (70), id = 70 Or 512 = 582 and lParam = 2 Or 70 * 65536 = 4587522.
         id = key Or (modifier * 256)
         lParam = New IntPtr(modifier Or (key * 65536))
 
-        bln = clsEtc.RegisterHotKey(hWnd, id, modifier, key)
+        intResult = clsEtc.RegisterHotKey(hWnd, id, modifier, key)
 
-        Return bln <> 0
+        Return intResult <> 0
 
     End Function
     Const WM_HOTKEY As Integer = &H312
